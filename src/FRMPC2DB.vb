@@ -37,7 +37,6 @@ Public Class FRMPC2DB
             With IoPort
                 .PortName = strComPort
                 .Handshake = IO.Ports.Handshake.None
-                .ReceivedBytesThreshold = 1
                 .RtsEnable = True
 
                 .BaudRate = 2400
@@ -90,7 +89,7 @@ Public Class FRMPC2DB
             Try
                 Dim filewrite As New StreamWriter(My.Application.Info.DirectoryPath & "\" & strRecdFileName)
 
-                nRecs = ((Len(lblDisplay.Text)) - 2) / 54
+                nRecs = ((Len(lblDisplay.Text)) - 2) / 55
                 ProgressBar1.Value = 1
                 ProgressBar1.Maximum = nRecs * 1.5
                 Do Until intCtr >= nRecs
