@@ -43,6 +43,8 @@ Public Class FRMPC2DB
                 .DataBits = 8
                 .Parity = IO.Ports.Parity.None
                 .StopBits = IO.Ports.StopBits.One
+                ' A device that stops sending before its Ctrl-Z makes ReadChar throw instead of hanging.
+                .ReadTimeout = 5000
 
                 .Open()
                 ' The "0" asks the device to start sending; the pause gives it time to respond

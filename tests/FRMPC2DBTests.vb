@@ -43,14 +43,21 @@ Public Class FRMPC2DBTests
     Public Sub Version2CountsEveryRecordOfALongDay()
         Dim strSample As String = File.ReadAllText(Path.Combine(strDir, "stubs", "collection-v2.txt"))
         Dim strLongDay As String = Path.Combine(strDir, "longday-v2.txt")
-        File.WriteAllText(strLongDay, Mid$(strSample, 1, 55) & String.Concat(Enumerable.Repeat(Mid$(strSample, 56, 55), 26)) & vbCr)
+        File.WriteAllText(strLongDay, Mid$(strSample, 1, 55) & String.Concat(Enumerable.Repeat(Mid$(strSample, 56, 55), 26)) & vbCr & Chr(26))
         Call GetData(strPort, "2", strLongDay)
         Assert.Equal(1 + 26 + 1, File.ReadAllLines(strRecdFile).Length)
     End Sub
 
+    ' A port that cannot be opened, and a device that stops sending before its Ctrl-Z.
     <Fact>
-    Public Sub PortThatCannotBeOpenedWritesNoFileAndEnablesButton()
+    Public Sub FailedGetDataWritesNoFileAndEnablesButton()
         Using frm As FRMPC2DB = GetData(Path.Combine(strDir, "no-such-port"), "2", Nothing)
+            Assert.False(File.Exists(strRecdFile))
+            Assert.True(frm.CMDSENDDATA.Enabled)
+        End Using
+        Dim strCutShort As String = Path.Combine(strDir, "cutshort-v2.txt")
+        File.WriteAllText(strCutShort, Mid$(File.ReadAllText(Path.Combine(strDir, "stubs", "collection-v2.txt")), 1, 120))
+        Using frm As FRMPC2DB = GetData(strPort, "2", strCutShort)
             Assert.False(File.Exists(strRecdFile))
             Assert.True(frm.CMDSENDDATA.Enabled)
         End Using
