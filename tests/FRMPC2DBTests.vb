@@ -5,6 +5,7 @@ Public Class FRMPC2DBTests
     Private ReadOnly strDownload As String = Path.Combine(strDir, "download")
     Private ReadOnly strRecdFile As String = Path.Combine(strDir, "RECD.TXT")
     Private ReadOnly strPort As String = Path.Combine(strDir, "ttyDB2PC")
+    Private ReadOnly strSampleV2 As String = Path.Combine(strDir, "stubs", "collection-v2.txt")
 
     <Fact>
     Public Sub ShownFormMakesDownloadFolder()
@@ -17,7 +18,7 @@ Public Class FRMPC2DBTests
 
     <Fact>
     Public Sub Version2WritesHeaderAndAccountLines()
-        Dim frm As FRMPC2DB = GetData(strPort, "2", Path.Combine(strDir, "stubs", "collection-v2.txt"))
+        Dim frm As FRMPC2DB = GetData(strPort, "2", strSampleV2)
         Assert.Equal({"000000103,0000003,0001750         ,0012007,15122026,12340000",
                       "000000101,0000500,RAMESH KUMAR    ,0012500,01042026,0000500 ",
                       "000000102,0000750,SUNITA DEVI     ,0030750,15062025,0001250 ",
@@ -41,7 +42,7 @@ Public Class FRMPC2DBTests
     ' Version=2 records are 55 characters long; a day of 26 accounts must give 26 lines, no more.
     <Fact>
     Public Sub Version2CountsEveryRecordOfALongDay()
-        Dim strSample As String = File.ReadAllText(Path.Combine(strDir, "stubs", "collection-v2.txt"))
+        Dim strSample As String = File.ReadAllText(strSampleV2)
         Dim strLongDay As String = Path.Combine(strDir, "longday-v2.txt")
         File.WriteAllText(strLongDay, Mid$(strSample, 1, 55) & String.Concat(Enumerable.Repeat(Mid$(strSample, 56, 55), 26)) & vbCr & Chr(26))
         Call GetData(strPort, "2", strLongDay)
@@ -56,7 +57,7 @@ Public Class FRMPC2DBTests
             Assert.True(frm.CMDSENDDATA.Enabled)
         End Using
         Dim strCutShort As String = Path.Combine(strDir, "cutshort-v2.txt")
-        File.WriteAllText(strCutShort, Mid$(File.ReadAllText(Path.Combine(strDir, "stubs", "collection-v2.txt")), 1, 120))
+        File.WriteAllText(strCutShort, Mid$(File.ReadAllText(strSampleV2), 1, 120))
         Using frm As FRMPC2DB = GetData(strPort, "2", strCutShort)
             Assert.False(File.Exists(strRecdFile))
             Assert.True(frm.CMDSENDDATA.Enabled)
