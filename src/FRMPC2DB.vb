@@ -13,17 +13,8 @@ Public Class FRMPC2DB
 
     Private Sub CMDSENDDATA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CMDSENDDATA.Click
         Dim Outputmessage As String
-        Dim chrReadBuff As Short
         Dim RecBuffer As String
 
-        Dim strData As Object
-        Dim strDataCollector As Object
-
-        Dim counter As Short
-
-        chrReadBuff = 0
-        strDataCollector = String.Empty
-        strData = "0"
         ' DoEvents in the read loop lets clicks through, so the button stays disabled until
         ' success or failure re-enables it.
         CMDSENDDATA.Enabled = False
@@ -49,10 +40,8 @@ Public Class FRMPC2DB
                 .Open()
                 ' The "0" asks the device to start sending; the pause gives it time to respond
                 ' before reading.
-                .Write(strData)
+                .Write("0")
                 Sleep(500)
-                Dim intcounter As Object = 1
-                chrReadBuff = 1
                 Do
                     Outputmessage = Chr(.ReadChar)
                     lblDisplay.Text = Outputmessage & lblDisplay.Text
@@ -60,7 +49,6 @@ Public Class FRMPC2DB
                     Application.DoEvents()
 
                 Loop Until Asc(Outputmessage) = 26
-                counter = counter + 1
                 ' CreateFile parses lblDisplay.Text, so the text must be set here in arrival order
                 ' before it is called.
                 lblDisplay.Text = RecBuffer
